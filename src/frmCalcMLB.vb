@@ -14,18 +14,19 @@ Public Class frmCalcMLB
     Private Sub frmCalcMLB_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Settings and the exclude list are loaded only when a connection string was supplied.
         If Not IsNothing(ConnString) AndAlso ConnString.Length > 0 Then
+            My.Settings.ConnectionStr = ConnString
+            ' Set before LoadSettings, so tbBGC shows the BGC given at start and SaveSettings
+            ' keeps it.
+            My.Settings.BGC = BGC
             LoadSettings()
             InitExcludeList()
-            My.Settings.ConnectionStr = ConnString
-            ' LoadSettings has already run, so tbBGC shows the previously saved value, and
-            ' SaveSettings later writes tbBGC back over this one.
-            My.Settings.BGC = BGC
 
 
             cbEnableChanging.Checked = False
             GroupBox1.Enabled = False
         Else
             MsgBox("Connection not initialised, shutting down")
+            Me.Close()
         End If
 
 
