@@ -28,7 +28,7 @@ Public Class Herd
         info.UseShellExecute = False
         info.RedirectStandardOutput = True
         server = Process.Start(info)
-        server.StandardOutput.ReadLine()
+        If server.StandardOutput.ReadLine() Is Nothing Then Throw New InvalidOperationException("The SQL Server stand-in did not start.")
         ConnString = "Server=127.0.0.1," & port & ";Database=Herd;User Id=sa;Password=sa"
     End Sub
 
