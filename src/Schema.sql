@@ -25,6 +25,6 @@ CREATE TABLE Setup_TraitCodes (
 CREATE TABLE Animal_Traits (
     AnimalGUID uniqueidentifier NOT NULL,
     TraitCodeGUID uniqueidentifier NOT NULL,
-    TraitValue nvarchar(50) NULL,
+    TraitValue text NULL,
     TraitDate datetime NULL
 );
