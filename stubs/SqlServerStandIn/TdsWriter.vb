@@ -5,6 +5,8 @@ Public Class TdsWriter
     Private ReadOnly w As New BinaryWriter(buffer)
     ' SQL collation (LCID 1033, sort id 52), sent at login and with every NVARCHAR column.
     Private Shared ReadOnly Collation() As Byte = {&H9, &H4, &HD0, &H0, &H34}
+    ' The server name given at login and in errors.
+    Private Const ServerName As String = "SqlServerStandIn"
 
     Public Sub PreLogin()
         ' Options VERSION, ENCRYPTION, INSTOPT, THREADID, MARS: type, offset and length
@@ -35,11 +37,10 @@ Public Class TdsWriter
         w.Write(Collation)
         w.Write(CByte(0))
         ' LOGINACK: interface 1, TDS 7.4, server name and version.
-        Dim server As String = "SqlServerStandIn"
         w.Write(CByte(&HAD))
-        w.Write(CUShort(1 + 4 + 1 + server.Length * 2 + 4))
+        w.Write(CUShort(1 + 4 + 1 + ServerName.Length * 2 + 4))
         w.Write(New Byte() {1, &H74, 0, 0, 4})
-        BVarChar(server)
+        BVarChar(ServerName)
         w.Write(New Byte() {16, 0, 0, 0})
         Done(&HFD, 0, 0)
     End Sub
@@ -112,14 +113,13 @@ Public Class TdsWriter
     End Function
 
     Public Sub ErrorToken(ByVal message As String)
-        Dim server As String = "SqlServerStandIn"
         w.Write(CByte(&HAA))
-        w.Write(CUShort(4 + 1 + 1 + 2 + message.Length * 2 + 1 + server.Length * 2 + 1 + 4))
+        w.Write(CUShort(4 + 1 + 1 + 2 + message.Length * 2 + 1 + ServerName.Length * 2 + 1 + 4))
         w.Write(50000)
         w.Write(New Byte() {1, 16})
         w.Write(CUShort(message.Length))
         w.Write(Encoding.Unicode.GetBytes(message))
-        BVarChar(server)
+        BVarChar(ServerName)
         BVarChar("")
         w.Write(1)
     End Sub
