@@ -43,13 +43,13 @@ Public Class clsDBLogic
             MsgBox(ex1.Message)
         Catch ex2 As InvalidOperationException
             MsgBox(ex2.Message)
+        Finally
+            Poolcon.Close()
+            cmdSelect.Dispose()
+            cmdSelect = Nothing
+            Poolcon.Dispose()
+            Poolcon = Nothing
         End Try
-
-        Poolcon.Close()
-        cmdSelect.Dispose()
-        cmdSelect = Nothing
-        Poolcon.Dispose()
-        Poolcon = Nothing
 
         Return dtDams
 
@@ -97,13 +97,13 @@ Public Class clsDBLogic
             MsgBox(ex1.Message)
         Catch ex2 As InvalidOperationException
             MsgBox(ex2.Message)
+        Finally
+            Poolcon.Close()
+            cmdSelect.Dispose()
+            cmdSelect = Nothing
+            Poolcon.Dispose()
+            Poolcon = Nothing
         End Try
-
-        Poolcon.Close()
-        cmdSelect.Dispose()
-        cmdSelect = Nothing
-        Poolcon.Dispose()
-        Poolcon = Nothing
 
         Return dtFemales
 
@@ -129,13 +129,13 @@ Public Class clsDBLogic
             MsgBox(ex1.Message)
         Catch ex2 As InvalidOperationException
             MsgBox(ex2.Message)
+        Finally
+            Poolcon.Close()
+            cmdSelect.Dispose()
+            cmdSelect = Nothing
+            Poolcon.Dispose()
+            Poolcon = Nothing
         End Try
-
-        Poolcon.Close()
-        cmdSelect.Dispose()
-        cmdSelect = Nothing
-        Poolcon.Dispose()
-        Poolcon = Nothing
 
         Return strAnimalTag
 
@@ -162,13 +162,13 @@ Public Class clsDBLogic
             MsgBox(ex1.Message)
         Catch ex2 As InvalidOperationException
             MsgBox(ex2.Message)
+        Finally
+            Poolcon.Close()
+            cmdSelect.Dispose()
+            cmdSelect = Nothing
+            Poolcon.Dispose()
+            Poolcon = Nothing
         End Try
-
-        Poolcon.Close()
-        cmdSelect.Dispose()
-        cmdSelect = Nothing
-        Poolcon.Dispose()
-        Poolcon = Nothing
 
         Return DamGUID
 
@@ -205,14 +205,13 @@ Public Class clsDBLogic
             MsgBox(ex1.Message)
         Catch ex2 As InvalidOperationException
             MsgBox(ex2.Message)
+        Finally
+            Poolcon.Close()
+            cmdSelect.Dispose()
+            cmdSelect = Nothing
+            Poolcon.Dispose()
+            Poolcon = Nothing
         End Try
-
-
-        Poolcon.Close()
-        cmdSelect.Dispose()
-        cmdSelect = Nothing
-        Poolcon.Dispose()
-        Poolcon = Nothing
 
         Return dtSiblings
 
@@ -247,14 +246,13 @@ Public Class clsDBLogic
             MsgBox(ex1.Message)
         Catch ex2 As InvalidOperationException
             MsgBox(ex2.Message)
+        Finally
+            Poolcon.Close()
+            cmdSelect.Dispose()
+            cmdSelect = Nothing
+            Poolcon.Dispose()
+            Poolcon = Nothing
         End Try
-
-
-        Poolcon.Close()
-        cmdSelect.Dispose()
-        cmdSelect = Nothing
-        Poolcon.Dispose()
-        Poolcon = Nothing
 
         Return dtProg
 
@@ -280,20 +278,21 @@ Public Class clsDBLogic
             Poolcon.Open()
 
             ' If the animal has no matching trait, ExecuteScalar gives Nothing and that is
-            ' returned.
-            MlbValue = cmdSelect.ExecuteScalar
+            ' returned. A null TraitValue leaves the empty string.
+            Dim TraitValue As Object = cmdSelect.ExecuteScalar
+            If Not IsDBNull(TraitValue) Then MlbValue = TraitValue
 
         Catch ex1 As OleDb.OleDbException
             MsgBox(ex1.Message)
         Catch ex2 As InvalidOperationException
             MsgBox(ex2.Message)
+        Finally
+            Poolcon.Close()
+            cmdSelect.Dispose()
+            cmdSelect = Nothing
+            Poolcon.Dispose()
+            Poolcon = Nothing
         End Try
-
-        Poolcon.Close()
-        cmdSelect.Dispose()
-        cmdSelect = Nothing
-        Poolcon.Dispose()
-        Poolcon = Nothing
 
         Return MlbValue
 
@@ -308,9 +307,9 @@ Public Class clsDBLogic
 
         Dim Poolcon As New SqlConnection(My.Settings.ConnectionStr)
         ' The column name is bracket-quoted with any ] doubled, so MatchField stays one
-        ' identifier. The Double is turned into text with the current culture, so 1.5 may be
-        ' written as '1,5'.
-        Dim strCriteria As String = "Update Animal_Animals set [" & If(MatchField, "").Replace("]", "]]") & "] = '" & UpdatedMLBCode & "' where AnimalGUID ='" & DamGUID.ToString & "'"
+        ' identifier. The Double is turned into text with the invariant culture, so 1.5 is
+        ' written as '1.5' on any machine.
+        Dim strCriteria As String = "Update Animal_Animals set [" & If(MatchField, "").Replace("]", "]]") & "] = '" & UpdatedMLBCode.ToString(Globalization.CultureInfo.InvariantCulture) & "' where AnimalGUID ='" & DamGUID.ToString & "'"
         Dim cmdSelect As SqlCommand = New SqlCommand(strCriteria, Poolcon)
 
         Try
@@ -320,14 +319,13 @@ Public Class clsDBLogic
             MsgBox(ex1.Message)
         Catch ex2 As InvalidOperationException
             MsgBox(ex2.Message)
+        Finally
+            Poolcon.Close()
+            cmdSelect.Dispose()
+            cmdSelect = Nothing
+            Poolcon.Dispose()
+            Poolcon = Nothing
         End Try
-
-
-        Poolcon.Close()
-        cmdSelect.Dispose()
-        cmdSelect = Nothing
-        Poolcon.Dispose()
-        Poolcon = Nothing
 
     End Function
 
@@ -348,14 +346,13 @@ Public Class clsDBLogic
             MsgBox(ex1.Message)
         Catch ex2 As InvalidOperationException
             MsgBox(ex2.Message)
+        Finally
+            Poolcon.Close()
+            cmdSelect.Dispose()
+            cmdSelect = Nothing
+            Poolcon.Dispose()
+            Poolcon = Nothing
         End Try
-
-
-        Poolcon.Close()
-        cmdSelect.Dispose()
-        cmdSelect = Nothing
-        Poolcon.Dispose()
-        Poolcon = Nothing
 
 
     End Sub

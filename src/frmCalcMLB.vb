@@ -283,7 +283,7 @@ Public Class frmCalcMLB
                 If creatingCode.EndsWith(tbValueSep.Text) Then creatingCode = creatingCode.Substring(0, creatingCode.Length - tbValueSep.Text.Length)
                 clsLogic.UpdateDamsMLBcode(DamGUID, creatingCode, tbProgenyStoreField.Text)
                 'Write the average MLB score to the database
-                clsLogic.UpdateDamsMLBcode(DamGUID, Math.Round(total / scoreCount, 2).ToString, "ProgenyMLBAvg")
+                clsLogic.UpdateDamsMLBcode(DamGUID, Math.Round(total / scoreCount, 2).ToString(Globalization.CultureInfo.InvariantCulture), "ProgenyMLBAvg")
                 ResultsStr &= "Updated Progeny Marbling Code of Dam " & sDamTag & "  to  " & creatingCode & vbCrLf
             End If
 
@@ -378,7 +378,7 @@ Public Class frmCalcMLB
 
                     If creatingCode.EndsWith(tbValueSep.Text) Then creatingCode = creatingCode.Substring(0, creatingCode.Length - tbValueSep.Text.Length)
                     clsLogic.UpdateDamsMLBcode(DamGUID, creatingCode, tbSiblingStoreField.Text)
-                    clsLogic.UpdateDamsMLBcode(DamGUID, Math.Round(total / scoreCount, 2).ToString, "SiblingMLBAvg")
+                    clsLogic.UpdateDamsMLBcode(DamGUID, Math.Round(total / scoreCount, 2).ToString(Globalization.CultureInfo.InvariantCulture), "SiblingMLBAvg")
                     ResultsStr &= "Updated Sibling Marbling Code of Animal  " & sDamTag & " to " & creatingCode & vbCrLf
                 End If
             End If

@@ -19,10 +19,18 @@ Public Class ProcessTests
 
     <Fact>
     Public Sub SiblingCodesLeaveTheFemaleHerselfOut()
+        Dim culture As Globalization.CultureInfo = Globalization.CultureInfo.CurrentCulture
         Using herd As New Herd
-            Herd.ProcessAndReadReport(herd.Show())
+            ' On a machine that writes decimals with a comma, averages are still stored as numbers.
+            Globalization.CultureInfo.CurrentCulture = New Globalization.CultureInfo("de-DE")
+            Try
+                Herd.ProcessAndReadReport(herd.Show())
+            Finally
+                Globalization.CultureInfo.CurrentCulture = culture
+            End Try
             Assert.Equal("MB-7", herd.Field("SiblingMLBScores", "RED 1901"))
             Assert.Equal(7.0, herd.Field("SiblingMLBAvg", "RED 1901"))
+            Assert.Equal(7.67, herd.Field("SiblingMLBAvg", "RED 1902"))
             Assert.Equal("MB-4-6-8", herd.Field("SiblingMLBScores", "RED 2102"))
             ' A female with no dam, and one whose dam is excluded, get none.
             Assert.Equal(DBNull.Value, herd.Field("SiblingMLBScores", "RED 101"))
