@@ -210,16 +210,16 @@ Public Class frmCalcMLB
     Private Sub CalculateProgenyMLBCodes()
         'All Dams
         'For each dam, calculate new marbling code and new average
-        Dim romTable As New DataTable
+        Dim dtDams As DataTable
         Dim CurrentDam As Integer = 0
 
-        romTable = clsLogic.DT_Dams
+        dtDams = clsLogic.DT_Dams
 
 
         CurrentDam = 0
-        Dim amount As Integer = romTable.Rows.Count
+        Dim amount As Integer = dtDams.Rows.Count
         pbCurrent.Maximum = amount
-        For Each dr As DataRow In romTable.Rows
+        For Each dr As DataRow In dtDams.Rows
             ' A failure outside the per-row Try ends the whole run in btnProcess_Click's handler,
             ' and dams already written stay written.
             Dim sDamTag As String = dr("DamTag")
@@ -232,7 +232,7 @@ Public Class frmCalcMLB
             Dim creatingCode As String
             creatingCode = tbCodePrefix.Text
 
-            Dim ProgenyTable As New DataTable
+            Dim ProgenyTable As DataTable
             ProgenyTable = clsLogic.DT_Prog(DamGUID)
 
             If Not DamIsInExcludeList(sDamTag) Then
@@ -302,14 +302,14 @@ Public Class frmCalcMLB
     ''' average under her own GUID.
     ''' </summary>
     Private Sub CalculateSiblingMLBCodes()
-        Dim romTable As New DataTable
+        Dim dtFemales As DataTable
         Dim CurrentDam As Integer = 0
 
-        romTable = clsLogic.DT_Females
+        dtFemales = clsLogic.DT_Females
         CurrentDam = 0
-        Dim amount As Integer = romTable.Rows.Count
+        Dim amount As Integer = dtFemales.Rows.Count
         pbCurrent.Maximum = amount
-        For Each dr As DataRow In romTable.Rows
+        For Each dr As DataRow In dtFemales.Rows
             Dim CurrentGuid As Guid
             Dim sDamTag As String
             Dim DamGUID As Guid
@@ -334,7 +334,7 @@ Public Class frmCalcMLB
 
                 ' Exclusion is checked against her dam's tag, not the female's own tag.
                 If Not DamIsInExcludeList(DamTag) Then
-                    Dim SiblingsTable As New DataTable
+                    Dim SiblingsTable As DataTable
                     SiblingsTable = clsLogic.DT_Siblings(CurrentGuid)
 
                     If SiblingsTable.Rows.Count >= My.Settings.ProgenyLimit Then
