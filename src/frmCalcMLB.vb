@@ -245,14 +245,14 @@ Public Class frmCalcMLB
                     For Each drprogeny As DataRow In ProgenyTable.Rows
                         ' A failure on one progeny row drops only that row, with no message.
                         Try
-                            Dim currentProgeny As String
-                            currentProgeny = clsLogic.GetAnimalsMLBTraitValue(New Guid(drprogeny("ProgenyGUID").ToString), tbMLBTraitCode.Text)
-                            If Not currentProgeny Is Nothing AndAlso currentProgeny.Length > 0 Then
+                            Dim currentScore As String
+                            currentScore = clsLogic.GetAnimalsMLBTraitValue(New Guid(drprogeny("ProgenyGUID").ToString), tbMLBTraitCode.Text)
+                            If Not currentScore Is Nothing AndAlso currentScore.Length > 0 Then
 
                                 Try
-                                    If IsNumeric(currentProgeny) Then
-                                        creatingCode &= currentProgeny & tbValueSep.Text
-                                        total += CType(currentProgeny, Double)
+                                    If IsNumeric(currentScore) Then
+                                        creatingCode &= currentScore & tbValueSep.Text
+                                        total += CType(currentScore, Double)
                                         scoreCount += 1
                                     Else
                                         ' A non-numeric score is left out of both the code and the
@@ -346,15 +346,15 @@ Public Class frmCalcMLB
                                 ' Column 0 of the sibling row is compared with the female's own
                                 ' GUID so she is left out of her own sibling list.
                                 If Not dr_Sib(0) = DamGUID.ToString Then
-                                    Dim currentProgeny As String
+                                    Dim currentScore As String
 
-                                    currentProgeny = clsLogic.GetAnimalsMLBTraitValue(New Guid(dr_Sib("SiblingGUID").ToString), tbMLBTraitCode.Text)
+                                    currentScore = clsLogic.GetAnimalsMLBTraitValue(New Guid(dr_Sib("SiblingGUID").ToString), tbMLBTraitCode.Text)
 
-                                    If Not currentProgeny Is Nothing AndAlso currentProgeny.Length > 0 Then
+                                    If Not currentScore Is Nothing AndAlso currentScore.Length > 0 Then
                                         Try
-                                            If IsNumeric(currentProgeny) Then
-                                                creatingCode &= currentProgeny & tbValueSep.Text
-                                                total += CType(currentProgeny, Double)
+                                            If IsNumeric(currentScore) Then
+                                                creatingCode &= currentScore & tbValueSep.Text
+                                                total += CType(currentScore, Double)
                                                 scoreCount += 1
 
                                             Else
