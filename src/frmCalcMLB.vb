@@ -303,49 +303,49 @@ Public Class frmCalcMLB
     ''' </summary>
     Private Sub CalculateSiblingMLBCodes()
         Dim dtFemales As DataTable
-        Dim CurrentDam As Integer = 0
+        Dim CurrentAnimal As Integer = 0
 
         dtFemales = clsLogic.DT_Females
-        CurrentDam = 0
+        CurrentAnimal = 0
         Dim amount As Integer = dtFemales.Rows.Count
         pbCurrent.Maximum = amount
         For Each dr As DataRow In dtFemales.Rows
-            Dim CurrentGuid As Guid
-            Dim sDamTag As String
             Dim DamGUID As Guid
+            Dim sAnimalTag As String
+            Dim AnimalGUID As Guid
 
-            sDamTag = dr("DamTag")
-            DamGUID = dr("DamGUID")
+            sAnimalTag = dr("DamTag")
+            AnimalGUID = dr("DamGUID")
 
-            lblCurrentActivity.Text = "Updating Animal - " + sDamTag
+            lblCurrentActivity.Text = "Updating Animal - " + sAnimalTag
 
-            'Loop through all progeny
+            'Loop through all siblings
             Dim total As Double = 0
             Dim scoreCount As Integer = 0
 
             Dim creatingCode As String
             creatingCode = tbCodePrefix.Text
-            CurrentGuid = clsLogic.GetAnimalsDam(DamGUID)
+            DamGUID = clsLogic.GetAnimalsDam(AnimalGUID)
 
             ' A female with no recorded dam (empty Guid) gets no sibling code and no message.
-            If Not IsNothing(CurrentGuid) AndAlso CurrentGuid <> Guid.Empty Then
-                Dim DamTag As String = clsLogic.GetAnimalsDamTag(DamGUID)
+            If DamGUID <> Guid.Empty Then
+                Dim DamTag As String = clsLogic.GetAnimalsDamTag(AnimalGUID)
 
 
                 ' Exclusion is checked against her dam's tag, not the female's own tag.
                 If Not DamIsInExcludeList(DamTag) Then
                     Dim SiblingsTable As DataTable
-                    SiblingsTable = clsLogic.DT_Siblings(CurrentGuid)
+                    SiblingsTable = clsLogic.DT_Siblings(DamGUID)
 
                     If SiblingsTable.Rows.Count >= My.Settings.ProgenyLimit Then
-                        ResultsStr &= "Skipped Sibling Marbling Code of animal " & sDamTag & "  due to amount of Siblings (Dam:" & DamTag & "); it is recommended you add this Dam to the exclude list. " & vbCrLf
+                        ResultsStr &= "Skipped Sibling Marbling Code of animal " & sAnimalTag & "  due to amount of Siblings (Dam:" & DamTag & "); it is recommended you add this Dam to the exclude list. " & vbCrLf
                     Else
 
                         For Each dr_Sib As DataRow In SiblingsTable.Rows
                             Try
                                 ' Column 0 of the sibling row is compared with the female's own
                                 ' GUID so she is left out of her own sibling list.
-                                If Not dr_Sib(0) = DamGUID.ToString Then
+                                If Not dr_Sib(0) = AnimalGUID.ToString Then
                                     Dim currentScore As String
 
                                     currentScore = clsLogic.GetAnimalsMLBTraitValue(New Guid(dr_Sib("SiblingGUID").ToString), tbMLBTraitCode.Text)
@@ -358,12 +358,12 @@ Public Class frmCalcMLB
                                                 scoreCount += 1
 
                                             Else
-                                                ResultsStr &= "Skipped Sibling Marbling Code of Dam " & sDamTag & "  because one of the progeny MB scores was not a number " & vbCrLf
+                                                ResultsStr &= "Skipped Sibling Marbling Code of Dam " & sAnimalTag & "  because one of the progeny MB scores was not a number " & vbCrLf
 
                                             End If
 
                                         Catch cx As Exception
-                                            ResultsStr &= "Skipped Sibling Marbling Code of Dam " & sDamTag & "  because one of the progeny MB scores was not a number " & vbCrLf
+                                            ResultsStr &= "Skipped Sibling Marbling Code of Dam " & sAnimalTag & "  because one of the progeny MB scores was not a number " & vbCrLf
                                         End Try
                                     End If
                                 End If
@@ -377,14 +377,14 @@ Public Class frmCalcMLB
                 If creatingCode.Length > tbCodePrefix.Text.Length Then
 
                     If creatingCode.EndsWith(tbValueSep.Text) Then creatingCode = creatingCode.Substring(0, creatingCode.Length - tbValueSep.Text.Length)
-                    clsLogic.UpdateDamsMLBcode(DamGUID, creatingCode, tbSiblingStoreField.Text)
-                    clsLogic.UpdateDamsMLBcode(DamGUID, Math.Round(total / scoreCount, 2).ToString(Globalization.CultureInfo.InvariantCulture), "SiblingMLBAvg")
-                    ResultsStr &= "Updated Sibling Marbling Code of Animal  " & sDamTag & " to " & creatingCode & vbCrLf
+                    clsLogic.UpdateDamsMLBcode(AnimalGUID, creatingCode, tbSiblingStoreField.Text)
+                    clsLogic.UpdateDamsMLBcode(AnimalGUID, Math.Round(total / scoreCount, 2).ToString(Globalization.CultureInfo.InvariantCulture), "SiblingMLBAvg")
+                    ResultsStr &= "Updated Sibling Marbling Code of Animal  " & sAnimalTag & " to " & creatingCode & vbCrLf
                 End If
             End If
-            CurrentDam += 1
-            If CurrentDam <= amount Then
-                pbCurrent.Value = CurrentDam
+            CurrentAnimal += 1
+            If CurrentAnimal <= amount Then
+                pbCurrent.Value = CurrentAnimal
                 System.Windows.Forms.Application.DoEvents()
             End If
         Next
