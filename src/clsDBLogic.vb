@@ -61,7 +61,7 @@ Public Class clsDBLogic
     ''' </summary>
     Public Function DT_Females() As DataTable
 
-        'This will return a datatable that will contain dams with Animal Guid stored as GUIDs
+        'This will return a datatable that will contain females with Animal Guid stored as GUIDs
 
         Dim dtFemales As New DataTable
         dtFemales.Columns.Add("DamTag")
@@ -83,13 +83,13 @@ Public Class clsDBLogic
             Dim drSelect As SqlDataReader = cmdSelect.ExecuteReader
 
             While drSelect.Read = True
-                Dim DamData(1) As Object
-                DamData(0) = drSelect.Item(0).ToString
+                Dim FemaleData(1) As Object
+                FemaleData(0) = drSelect.Item(0).ToString
                 ' The raw value goes into a column typed Guid, so the DataTable converts it on
                 ' Add.
-                DamData(1) = drSelect.Item(1)
-                If DamData(0).length > 0 Then
-                    dtFemales.Rows.Add(DamData)
+                FemaleData(1) = drSelect.Item(1)
+                If FemaleData(0).length > 0 Then
+                    dtFemales.Rows.Add(FemaleData)
                 End If
             End While
 
@@ -234,10 +234,10 @@ Public Class clsDBLogic
             Dim drSelect As SqlDataReader = cmdSelect.ExecuteReader
 
             While drSelect.Read = True
-                Dim SiblingData(0) As Object
+                Dim ProgenyData(0) As Object
                 Try
-                    SiblingData(0) = drSelect.Item(0).ToString
-                    dtProg.Rows.Add(SiblingData)
+                    ProgenyData(0) = drSelect.Item(0).ToString
+                    dtProg.Rows.Add(ProgenyData)
                 Catch ex As Exception
                 End Try
             End While
